@@ -346,6 +346,7 @@ Partial Public Class Form1
                 For i = intIHold To intFiles - 1
                     dblPositionX.Add(0.0)
                     dblPositionY.Add(plScenes.Item(i).duration)
+                    If dblPositionY(dblPositionY.Count - 1) = 0.0 Then dblPositionY(dblPositionY.Count - 1) = 10
                     blNextitem.Add(True)
                     blSlow.Add(False)
                     dblSlowX.Add(0.0)
@@ -385,6 +386,10 @@ Partial Public Class Form1
         Dim blAddRemove As Boolean = False
         Dim IhOLD As Integer
         Try
+            ' Mono's DomainUpDown keeps its selected index through Items.Clear, and a later
+            ' selection then reads an item that is gone: the selections are cleared first.
+            dmRemove.SelectedIndex = -1
+            dmAdd.SelectedIndex = -1
             dmRemove.Items.Clear()
             dmAdd.Items.Clear()
             For i = 0 To intScenes - 1

@@ -155,9 +155,10 @@ Partial Public Class Form1
 
             Next
 
-            ' Resize the scene fields tab control to accomodate the number of scene fields
-            If (Lines + intVertspace) > TabPage9.Size.Height Then
-                TabControl2.Size = New System.Drawing.Size(300, Lines + intVertspace + 20)
+            ' Resize the scene fields tab control to accomodate the number of scene fields, measured
+            ' from the last row as AddBoxes does
+            If (Pointpos.Y + intVertspace) > TabPage9.Size.Height Then
+                TabControl2.Size = New System.Drawing.Size(300, Pointpos.Y + intVertspace + 20)
                 ' cmdUpdate is kept 5 pixels below the bottom of TabControl2, the same gap
                 ' ChangeResolution uses.
                 Pointpos = cmdUpdate.Location
@@ -517,8 +518,12 @@ Partial Public Class Form1
                 intScenes = 0
 
                 Do While Not MyReader.EndOfData
-                    MyReader.ReadFields()
-                    intScenes += 1
+                    ' A malformed line is not counted here; the second pass skips it with its message.
+                    Try
+                        MyReader.ReadFields()
+                        intScenes += 1
+                    Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                    End Try
                 Loop
 
             End Using

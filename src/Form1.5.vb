@@ -153,6 +153,7 @@ Partial Public Class Form1
 
     Private Sub RecentFile_click(sender As Object, e As EventArgs)
         ' The menu item's text is the file path itself.
+        strScenesPath = sender.text
         OpenSMFile(sender.text)
     End Sub
 
@@ -174,9 +175,9 @@ Partial Public Class Form1
     End Function
 
     Private Sub EnableBoxes(sender As Object, e As EventArgs)
-        ' Mid is 1-based, so the seventh character of the sender's name picks the txtBox?C and
-        ' txtBox?D pair.
-        Dim BoxSuf As String = Mid(sender.name, 7, 1)
+        ' Mid is 1-based: the scene number runs from the seventh character of the sender's name to
+        ' the one before its last letter, and picks the txtBox?C and txtBox?D pair.
+        Dim BoxSuf As String = Mid(sender.name, 7, Len(sender.name) - 7)
         Dim BoxCInd As Integer = TabPage10.Controls.IndexOfKey("txtBox" + BoxSuf + "C")
         Dim BoxDInd As Integer = TabPage10.Controls.IndexOfKey("txtBox" + BoxSuf + "D")
 
