@@ -5,23 +5,66 @@ Imports SceneMax
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Drives the real Form1 from the state the program is in after its licence check.
+''' Drives the real Form1 from the state the program is in after its licence check, with the
+''' player stand-in reading real files.
 ''' </summary>
 Public Module Harness
 
+    Private Const Hidden = BindingFlags.Instance Or BindingFlags.NonPublic
+
+    ''' <summary>
+    ''' A Form1 as Form1_Load leaves it once the check has passed: blCMCheck set, and a fresh
+    ''' SceneMax app-data folder holding an empty Recent.txt.
+    ''' </summary>
     Public Function NewForm() As Form1
+        Dim appData = NewFolder()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", appData)
+        Directory.CreateDirectory(Path.Combine(appData, "SceneMax"))
+        File.Create(Path.Combine(appData, "SceneMax", "Recent.txt")).Close()
         Dim form As New Form1()
         form.blCMCheck = True
+        ' Shown as the user sees it, without Form1_Load: its licence check would end the process.
+        RemoveHandler form.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), form, "Form1_Load"), EventHandler)
+        form.Show()
         Return form
     End Function
 
-    Public Function [Call](form As Object, name As String, ParamArray args() As Object) As Object
-        Return form.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, args)
+    Public Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function
 
-    Public Function Field(form As Object, name As String) As Object
-        Return form.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form)
+    Public Function Run(target As Object, name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Hidden).Invoke(target, args)
     End Function
+
+    Public Function Field(target As Object, name As String) As Object
+        Return target.GetType().GetField(name, Hidden).GetValue(target)
+    End Function
+
+    Public Sub SetField(target As Object, name As String, value As Object)
+        target.GetType().GetField(name, Hidden).SetValue(target, value)
+    End Sub
+
+    ''' <summary>The scene box of a row: A start, B end, C and D slow start and end, E speed, F caption.</summary>
+    Public Function Box(form As Form1, row As Integer, letter As String) As TextBox
+        Return CType(form.Controls.Find("txtBox" & row & letter, True).Single(), TextBox)
+    End Function
+
+    ''' <summary>What ImportVideos does behind its licence check with the files chosen in its dialog.</summary>
+    Public Sub Import(form As Form1, ParamArray files() As String)
+        Dim working = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\SceneMax\SceneMax.wpl"
+        Dim known = CInt(Field(form, "intFiles"))
+        Dim entries = ""
+        For k = 0 To known - 1
+            entries &= "<media src=""" & CType(Field(form, "plScenes"), WMPLib.IWMPPlaylist).Item(k).sourceURL & """/>" & vbCrLf
+        Next
+        For Each file In files
+            entries &= "<media src=""" & file & """/>" & vbCrLf
+        Next
+        Run(form, "SavePlaylist", working, entries, "SceneMax Playlist", "Imported video files")
+        Run(form, "LoadPlaylist", working, known = 0)
+        Run(form, "SetControls")
+    End Sub
 
     ''' <summary>Writes an AVI whose header gives it the length in seconds (10 frames a second).</summary>
     Public Function Avi(folder As String, name As String, seconds As Integer) As String
@@ -36,6 +79,57 @@ Public Module Harness
             chunk("strf") : w.Write(40) : w.Write(40) : w.Write(New Byte(35) {})
         End Using
         Return path
+    End Function
+
+    ''' <summary>A form with two loaded videos, a and b, of the given lengths.</summary>
+    Public Function Loaded(Optional seconds As Integer = 30) As Form1
+        Dim form = NewForm()
+        Dim folder = NewFolder()
+        Import(form, Avi(folder, "a", seconds), Avi(folder, "b", seconds))
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Runs an action and answers the modal windows it opens: message boxes are read and closed,
+    ''' a file dialog is given the next of the file names, and any other form goes to other.
+    ''' </summary>
+    Public Function Answer(action As Action, Optional dialog As FileDialog = Nothing, Optional fileNames() As String = Nothing,
+                           Optional other As Action(Of Form) = Nothing) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim names As New Queue(Of String)(If(fileNames, {}))
+        Dim watcher As New Timer With {.Interval = 20}
+        AddHandler watcher.Tick,
+            Sub()
+                For Each open In Application.OpenForms.Cast(Of Form).ToList()
+                    Dim text = open.GetType().GetField("msgbox_text", Hidden)
+                    If text IsNot Nothing Then
+                        texts.Add(CStr(text.GetValue(open)))
+                        open.Close()
+                    ElseIf open.GetType().Name = "DialogForm" Then
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = names.Dequeue()
+                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+                    ElseIf other IsNot Nothing AndAlso open.Modal Then
+                        other(open)
+                    End If
+                Next
+            End Sub
+        watcher.Start()
+        Try
+            action()
+        Finally
+            watcher.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>Runs the message loop until the condition holds, for at most the given seconds.</summary>
+    Public Function Pump(condition As Func(Of Boolean), seconds As Double) As Boolean
+        Dim clock = Stopwatch.StartNew()
+        Do Until condition() OrElse clock.Elapsed.TotalSeconds > seconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Return condition()
     End Function
 
 End Module
