@@ -50,6 +50,31 @@ Public Module Harness
         Return CType(form.Controls.Find("txtBox" & row & letter, True).Single(), TextBox)
     End Function
 
+    ''' <summary>The texts of one column of scene boxes, row by row.</summary>
+    Public Function Rows(form As Form1, letter As String) As String()
+        Return Enumerable.Range(0, CInt(Field(form, "intScenes"))).Select(Function(row) Box(form, row, letter).Text).ToArray()
+    End Function
+
+    ''' <summary>Leaves a box, as moving the focus away from it does.</summary>
+    Public Sub Leave(box As Control)
+        GetType(Control).GetMethod("OnLeave", Hidden).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Adds a scene through the Add tab, and gives the messages it shows.</summary>
+    Public Function Add(form As Form1, start As String, [end] As String, line As Integer) As List(Of String)
+        form.txtXpoint.Text = start
+        form.txtYpoint.Text = [end]
+        form.dmAdd.SelectedIndex = line - 1
+        Return Answer(Sub() Press(form.cmdAdd))
+    End Function
+
+    ''' <summary>Clicks a button as the user does, on its tab page brought to the front.</summary>
+    Public Sub Press(button As Button)
+        Dim page = TryCast(button.Parent, TabPage)
+        If page IsNot Nothing Then CType(page.Parent, TabControl).SelectedTab = page
+        button.PerformClick()
+    End Sub
+
     ''' <summary>What ImportVideos does behind its licence check with the files chosen in its dialog.</summary>
     Public Sub Import(form As Form1, ParamArray files() As String)
         Dim working = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\SceneMax\SceneMax.wpl"

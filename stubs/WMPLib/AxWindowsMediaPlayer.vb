@@ -155,6 +155,11 @@ Namespace AxWMPLib
             End If
         End Sub
 
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then clock.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
