@@ -114,6 +114,15 @@ Public Module Harness
         Return form
     End Function
 
+    ''' <summary>Videos a and b, scene 1 cut to 0-10 s of a, and a scene of 12-20 s of a added after it.</summary>
+    Public Function ThreeScenes() As Form1
+        Dim form = Loaded()
+        Box(form, 0, "B").Text = "10"
+        form.cmdUpdate.PerformClick()
+        Assert.Empty(Add(form, "12", "20", 2))
+        Return form
+    End Function
+
     ''' <summary>
     ''' Runs an action and answers the modal windows it opens: message boxes are read and closed,
     ''' a file dialog is given the next of the file names, and any other form goes to other.

@@ -116,10 +116,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub AddInsertsASceneAtTheLine()
-        Using form = Loaded()
-            Box(form, 0, "B").Text = "10"
-            form.cmdUpdate.PerformClick()
-            Assert.Empty(Add(form, "12", "20", 2))
+        Using form = ThreeScenes()
             Assert.Equal({"0.0", "12.0", "0.0"}, Rows(form, "A"))
             Assert.Equal({"10.0", "20.0", "30.0"}, Rows(form, "B"))
             Assert.Equal({"a", "a", "b"}, Rows(form, "F"))
@@ -128,10 +125,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub RemoveTakesOutTheSceneAndHandsBackTheNextFlag()
-        Using form = Loaded()
-            Box(form, 0, "B").Text = "10"
-            form.cmdUpdate.PerformClick()
-            Add(form, "12", "20", 2)
+        Using form = ThreeScenes()
             Assert.Equal({"1", "2"}, form.dmRemove.Items.Cast(Of String))
             form.dmRemove.SelectedIndex = 1
             Press(form.cmdRemove)

@@ -61,10 +61,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub TimerEndsScenesJumpsSlowsDownAndLoops()
-        Using form = Loaded()
-            Box(form, 0, "B").Text = "10"
-            form.cmdUpdate.PerformClick()
-            Add(form, "12", "20", 2)
+        Using form = ThreeScenes()
             Box(form, 1, "C").Text = "14"
             Box(form, 1, "D").Text = "16"
             Box(form, 1, "E").Text = "25"
