@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports SceneMax
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

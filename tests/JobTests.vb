@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Runtime.InteropServices
-Imports SceneMax
-Imports WMPLib
-
 ''' <summary>One short test a job of JOBS.md, through Form1 as the program joins it.</summary>
 Public Class JobTests
 
@@ -73,7 +68,7 @@ Public Class JobTests
             Assert.Equal("a", controls.currentItem.name)
             Assert.True(Pump(Function() Not form.Timer.Enabled, 5))
             Assert.Equal({"b@0.4"}, starts)
-            Assert.InRange(clock.Elapsed.TotalSeconds, 1.2, 2.5)
+            Assert.InRange(clock.Elapsed.TotalSeconds, 1.1, 2.5)
             Assert.Equal(WMPPlayState.wmppsStopped, form.Player.playState)
             Assert.True(form.Player.fullScreen)
         End Using

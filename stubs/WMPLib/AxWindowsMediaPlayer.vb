@@ -1,9 +1,6 @@
 ' Stand-in for Windows Media Player's ActiveX control (AxWMPLib), which these machines lack: a plain
 ' control, with no picture or sound, that plays the items of its playlist by the clock. Its events
 ' come on the UI thread, as the real control's do.
-Imports System.ComponentModel
-Imports WMPLib
-
 Namespace AxWMPLib
 
     Public Class _WMPOCXEvents_CurrentItemChangeEvent

@@ -1,9 +1,6 @@
 ' Stand-in for Windows Media Player's type library (WMPLib), which these machines lack. It holds
 ' only what SceneMax calls: playlists read from the <media src="..."/> entries of a .wpl file, and
 ' media whose duration TagLibSharp reads from the file.
-Imports System.IO
-Imports System.Xml.Linq
-
 Namespace WMPLib
 
     Public Enum WMPPlayState
