@@ -12,10 +12,6 @@ Public Class AboutBox1
         Me.Controls.AddRange({LabelProductName, LabelVersion, OKButton})
         Me.AcceptButton = OKButton
         Me.ClientSize = New Size(255, 115)
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.MaximizeBox = False
-        Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
     End Sub
 
     Private Sub AboutBox1_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -25,6 +25,11 @@ Public Module Harness
         Return form
     End Function
 
+    ''' <summary>The paths in the Recent list file of the SceneMax app-data folder.</summary>
+    Public Function RecentList() As String()
+        Return File.ReadAllLines(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "SceneMax", "Recent.txt"))
+    End Function
+
     Public Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function

@@ -156,8 +156,7 @@ Public Class JobTests
         Assert.Equal({"a", "b"}, wpl.Descendants("media").Select(Function(m) Path.GetFileNameWithoutExtension(m.@src)))
         Assert.Equal("My title", wpl.<smax>.<smtitle>.Value)
         Assert.Equal("My description", wpl.<smax>.<smdesc>.Value)
-        Dim appData = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
-        Assert.Equal({zsm}, File.ReadAllLines(Path.Combine(appData, "SceneMax", "Recent.txt")))
+        Assert.Equal({zsm}, RecentList())
     End Sub
 
     <Fact>

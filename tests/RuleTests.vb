@@ -118,8 +118,7 @@ Public Class RuleTests
             For Each zsm In saved
                 Answer(AddressOf form.menuSaveAs.PerformClick, form.SaveFileDialog, {zsm})
             Next
-            Dim appData = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
-            Assert.Equal(saved.Skip(1), File.ReadAllLines(Path.Combine(appData, "SceneMax", "Recent.txt")))
+            Assert.Equal(saved.Skip(1), RecentList())
             Assert.Equal(saved.Skip(1), form.menuRecent.DropDownItems.Cast(Of ToolStripItem).Select(Function(item) item.Text))
         End Using
     End Sub
