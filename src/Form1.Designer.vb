@@ -885,7 +885,7 @@ Partial Class Form1
         '
         'HelpProvider
         '
-        Me.HelpProvider.HelpNamespace = "M:\Programming\SceneMax-docs\Help\SceneMax.chm"
+        Me.HelpProvider.HelpNamespace = Application.StartupPath + "\SceneMax.chm"
         '
         'Player
         '

@@ -35,14 +35,17 @@ Public Class JobTests
     Public Sub ImportPlaylistGivesOneScenePerItem()
         Dim folder = NewFolder()
         Dim wpl = Path.Combine(folder, "list.wpl")
+        ' The last item is given relative to the playlist's folder, as the player writes it.
+        Avi(Directory.CreateDirectory(Path.Combine(folder, "media")).FullName, "v7", 7)
         File.WriteAllText(wpl, "<?wpl version=""1.0""?><smil><head><title>Mine</title></head><body><seq>" &
-                          String.Concat(Enumerable.Range(1, 7).Select(Function(k) "<media src=""" & Avi(folder, "v" & k, k) & """/>")) &
-                          "</seq></body></smil>")
+                          String.Concat(Enumerable.Range(1, 6).Select(Function(k) "<media src=""" & Avi(folder, "v" & k, k) & """/>")) &
+                          "<media src=""media\v7.avi""/></seq></body></smil>")
         Using form = NewForm()
             Run(form, "LoadPlaylist", wpl, True)
             Run(form, "SetControls")
             Assert.Equal("7.0", Box(form, 6, "B").Text)
             Assert.Equal("v7", form.TabPage8.Controls("lblFileinfo6A").Text)
+            Assert.Equal("00:07", form.TabPage8.Controls("lblFileinfo6B").Text)
             Assert.Equal(7, form.dmAdd.Items.Count - 1)
             ' Seven rows overflow the pages: the tab control grows to hold the last one, and
             ' Update moves below it.
@@ -204,11 +207,14 @@ Public Class JobTests
     <Fact>
     Public Sub HelpFileShipsAndTheAboutBoxShowsAndCloses()
         Using form = NewForm()
-            ' Mono's Help.ShowHelp does nothing; the help file ships beside the program.
+            ' Mono's Help.ShowHelp does nothing; the help file ships beside the program, and F1
+            ' finds it there with its index.
             form.HelpToolStripMenuItem.PerformClick()
+            Assert.Equal(Application.StartupPath & "\SceneMax.chm", form.HelpProvider.HelpNamespace)
             Dim chm = File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(Form1).Assembly.Location), "SceneMax.chm"))
             Assert.Contains("/SceneMax.hhc", chm)
             Assert.Contains("/Controls-overview.htm", chm)
+            Assert.Contains("/$WWKeywordLinks/BTree", chm)
             Dim shown = ""
             Answer(AddressOf form.menuAbout.PerformClick,
                    other:=Sub(about)

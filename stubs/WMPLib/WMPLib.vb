@@ -1,6 +1,6 @@
 ' Stand-in for Windows Media Player's type library (WMPLib), which these machines lack. It holds
-' only what SceneMax calls: playlists read from the <media src="..."/> entries of a .wpl file, and
-' media whose duration TagLibSharp reads from the file.
+' only what SceneMax calls: playlists read from the <media src="..."/> entries of a .wpl file, each
+' src resolved against the playlist's folder, and media whose duration TagLibSharp reads from the file.
 Namespace WMPLib
 
     Public Enum WMPPlayState
@@ -89,7 +89,7 @@ Namespace WMPLib
             title = name
             Using stream = File.OpenRead(url)
                 For Each entry In XDocument.Load(stream).Descendants("media")
-                    items.Add(New Media(CStr(entry.Attribute("src"))))
+                    items.Add(New Media(Path.GetFullPath(Path.Combine(Path.GetDirectoryName(url), CStr(entry.Attribute("src"))))))
                 Next
             End Using
         End Sub
