@@ -13,11 +13,11 @@ Partial Public Class Form1
         Dim pntLocation As Point
         Dim intTxtVplace As Integer
         ' A length of 6 or more means at least one column exists, so the last column index is the
-        ' count to build on.
+        ' count to build on. With none, the new boxes start at column 0.
         If TxtPoints.Length >= 6 Then
             intBoxes = TxtPoints.GetUpperBound(1)
         Else
-            intBoxes = 0
+            intBoxes = -1
         End If
         If blAdd Then
             'ADDING TEXT BOXES
@@ -32,7 +32,8 @@ Partial Public Class Form1
                 Dim txtBoxE As TextBox
                 Dim txtBoxF As TextBox
                 Dim lblFile As Label
-                For i = 0 To intNumber - 1
+                ' A counter of its own: the form's i holds the scene being played.
+                For i As Integer = 0 To intNumber - 1
                     txtBoxA = New TextBox
                     txtBoxB = New TextBox
                     txtBoxC = New TextBox
@@ -148,11 +149,12 @@ Partial Public Class Form1
         'adds or removes labels for vids
         Dim intLabels As Integer
         Dim intLblVplace As Integer
-        ' A length of 2 or more means at least one column exists.
+        ' A length of 2 or more means at least one column exists; with none, the new labels start
+        ' at column 0.
         If lblClipinfo.Length >= 2 Then
             intLabels = lblClipinfo.GetUpperBound(1)
         Else
-            intLabels = 0
+            intLabels = -1
         End If
         If blAdd Then
             'ADDING LABELS
@@ -392,7 +394,8 @@ Partial Public Class Form1
             dmAdd.SelectedIndex = -1
             dmRemove.Items.Clear()
             dmAdd.Items.Clear()
-            For i = 0 To intScenes - 1
+            ' A counter of its own: the form's i holds the scene being played.
+            For i As Integer = 0 To intScenes - 1
                 ' FormatNumber with 1 decimal shows a value like 12.34 as "12.3".
                 TxtPoints(0, i).Text = FormatNumber(dblPositionX(i), 1)
                 TxtPoints(1, i).Text = FormatNumber(dblPositionY(i), 1)

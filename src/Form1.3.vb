@@ -254,7 +254,10 @@ Partial Public Class Form1
 
     ' Save the Windows Media Player playlist file
     Private Sub SavePlaylist(filepath As String, s2 As String, title As String, desc As String)
-        ' s2 holds the media elements and is inserted between <seq> and </seq>.
+        ' s2 holds the media elements and is inserted between <seq> and </seq>. The title and
+        ' description are escaped as XML text, as the callers escape the media paths.
+        title = Security.SecurityElement.Escape(title)
+        desc = Security.SecurityElement.Escape(desc)
         Dim s1 As String = "<?wpl version=" & Chr(34) & "1.0" & Chr(34) & "?>" & vbCrLf & "<smil>" & vbCrLf _
             & "<head>" & vbCrLf
         s1 = s1 & "<meta name=" & Chr(34) & "Generator" & Chr(34) & " content=" & Chr(34) & "Microsoft Windows Media Player -- 12.0.7601.24499" & Chr(34) & "/>" & vbCrLf
@@ -446,14 +449,14 @@ Partial Public Class Form1
                 If intFiles > 0 Then
                     For i = 0 To (intFiles - 1)
                         Playlist = Playlist & "<media src=" & Chr(34) & _
-                            plScenes.Item(i).sourceURL & Chr(34) & "/>" & vbCrLf
+                            Security.SecurityElement.Escape(plScenes.Item(i).sourceURL) & Chr(34) & "/>" & vbCrLf
                     Next
                 End If
 
                 ' Add the new files 
                 For i = 0 To OpenFileDialog.FileNames.Length - 1
                     Playlist = Playlist & "<media src=" & Chr(34) & _
-                        OpenFileDialog.FileNames(i) & Chr(34) & "/>" & vbCrLf
+                        Security.SecurityElement.Escape(OpenFileDialog.FileNames(i)) & Chr(34) & "/>" & vbCrLf
                 Next
 
                 ' Save the updated playlist
@@ -564,16 +567,16 @@ Partial Public Class Form1
                         For Each currentField In currentRow
 
                             ' Field order is X, Y, next-item flag, slow flag, slow X, slow Y, slow
-                            ' speed, caption. A row with fewer than eight fields leaves later
-                            ' lists shorter and misaligns every following scene. Fields past the
-                            ' eighth are ignored.
+                            ' speed, caption, the numbers with a decimal point in every culture. A
+                            ' row with fewer than eight fields leaves later lists shorter and
+                            ' misaligns every following scene. Fields past the eighth are ignored.
                             Select Case j
 
                                 Case 0
-                                    dblPositionX.Add(Convert.ToDouble(currentField))
+                                    dblPositionX.Add(Convert.ToDouble(currentField, Globalization.CultureInfo.InvariantCulture))
 
                                 Case 1
-                                    dblPositionY.Add(Convert.ToDouble(currentField))
+                                    dblPositionY.Add(Convert.ToDouble(currentField, Globalization.CultureInfo.InvariantCulture))
 
                                 Case 2
                                     ' Any value other than "True" counts as False.
@@ -597,13 +600,13 @@ Partial Public Class Form1
                                     End If
 
                                 Case 4
-                                    dblSlowX.Add(Convert.ToDouble(currentField))
+                                    dblSlowX.Add(Convert.ToDouble(currentField, Globalization.CultureInfo.InvariantCulture))
 
                                 Case 5
-                                    dblSlowY.Add(Convert.ToDouble(currentField))
+                                    dblSlowY.Add(Convert.ToDouble(currentField, Globalization.CultureInfo.InvariantCulture))
 
                                 Case 6
-                                    dblSlowspeed.Add(Convert.ToDouble(currentField))
+                                    dblSlowspeed.Add(Convert.ToDouble(currentField, Globalization.CultureInfo.InvariantCulture))
 
                                 Case 7
                                     strCaption.Add(currentField)
@@ -633,12 +636,16 @@ Partial Public Class Form1
 
         ' Extract title and description from the playlist file and assign to the form
         If FileIO.FileSystem.FileExists(strPlaylist) Then
-            strXMLdoc = XElement.Load(strPlaylist)
+            Try
+                strXMLdoc = XElement.Load(strPlaylist)
 
-            ' The playlist must contain smax/smtitle and smax/smdesc as written by SavePlaylist.
-            ' If either is missing, Element returns Nothing and this line throws outside any Try.
-            txtTitle.Text = strXMLdoc.Element("smax").Element("smtitle").Value
-            txtDesc.Text = strXMLdoc.Element("smax").Element("smdesc").Value
+                ' The playlist must contain smax/smtitle and smax/smdesc as written by SavePlaylist.
+                ' If either is missing, Element returns Nothing and the error message is shown.
+                txtTitle.Text = strXMLdoc.Element("smax").Element("smtitle").Value
+                txtDesc.Text = strXMLdoc.Element("smax").Element("smdesc").Value
+            Catch ex As Exception
+                MsgBox("Error loading playlist file. The exception is: " & ex.Message, MsgBoxStyle.Critical)
+            End Try
         End If
 
     End Sub

@@ -54,10 +54,10 @@ Partial Public Class Form1
                     Controller.stop()
                 End If
 
-                ' The playlist entries are built before the dialog. Each item becomes one line,
-                ' e.g. <media src="C:\v\a.mp4"/> followed by CR LF.
+                ' The playlist entries are built before the dialog. Each item becomes one line, its
+                ' path escaped as XML, e.g. <media src="C:\v\a.mp4"/> followed by CR LF.
                 For i = 0 To plScenes.count - 1
-                    strPlr = strPlr + "<media src=" + Chr(34) + plScenes(i).sourceURL + Chr(34) + "/>" + Chr(13) + Chr(10)
+                    strPlr = strPlr + "<media src=" + Chr(34) + Security.SecurityElement.Escape(plScenes(i).sourceURL) + Chr(34) + "/>" + Chr(13) + Chr(10)
                 Next i
 
                 If blNewfile = True Then
@@ -70,10 +70,11 @@ Partial Public Class Form1
                         SaveFileDialog.FileName = "MyScenes.zsm"
                     End If
 
-                    ' If the dialog is cancelled, strScenesPath keeps its earlier value. If that
-                    ' already ends in .zsm, the file is still written there.
+                    ' If the dialog is cancelled, nothing is written.
                     If SaveFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                         strScenesPath = SaveFileDialog.FileName
+                    Else
+                        Exit Sub
                     End If
                 End If
                 ' With blNewfile False no dialog is shown, so a path that has never been set fails
@@ -83,60 +84,61 @@ Partial Public Class Form1
                     ' The playlist sits beside the scene file with the same name, e.g.
                     ' C:\x\MyScenes.zsm gives C:\x\MyScenes.wpl.
                     strPlaylist = Strings.Left(strScenesPath, Len(strScenesPath) - 4) + ".wpl"
-                    Dim file As System.IO.StreamWriter
-                    ' False overwrites any existing file rather than appending.
-                    file = New System.IO.StreamWriter(strScenesPath, False)
-                    ''  write each scened into file on separate line as
-                    ''  <X>,<y>,<next playlist item>,<slow motion flag>,<slow motion X>,<Slow motion  y>,
-                    ''  <Slow motion speed in %>,<caption> 
-                    For i = 0 To intScenes - 1
-                        dblPositionX(i) = Convert.ToDouble(TxtPoints(0, i).Text)             ' get start of scene
-                        ' Start points pass 5.0 and end points pass 0.0 to CheckDuration. Only
-                        ' end-point resets get a message; start-point resets are just flagged so
-                        ' that the boxes are redrawn.
-                        blPointreset = CheckDuration(dblPositionX(i), intPlitem(i), 5.0)
-                        If blPointreset Then                                    '  if we reset the point, flag this
-                            blPointchanged = True
-                        End If
-                        dblPositionY(i) = Convert.ToDouble(TxtPoints(1, i).Text)             ' get end of scene
-                        blPointreset = CheckDuration(dblPositionY(i), intPlitem(i), 0.0)
-                        If blPointreset Then                                    '  if we reset the point, flag this
-                            MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
-                                   "It is reset to the end of the video.", MsgBoxStyle.Information)
-                            blPointchanged = True
-                        End If
-                        dblSlowX(i) = Convert.ToDouble(TxtPoints(2, i).Text)      ' get slow motionstart of scene
-                        blPointreset = CheckDuration(dblSlowX(i), intPlitem(i), 5.0)
-                        If blPointreset Then                          '  if we reset the point, flag this
-                            blPointchanged = True
-                        End If
-                        dblSlowY(i) = Convert.ToDouble(TxtPoints(3, i).Text)      ' get slow motion end of scene
-                        blPointreset = CheckDuration(dblSlowY(i), intPlitem(i), 0.0)
-                        If blPointreset Then                          '  if we reset the point, flag this
-                            MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
-                                   "It is reset to the end of the video.", MsgBoxStyle.Information)
-                            blPointchanged = True
-                        End If
-                        dblSlowspeed(i) = Convert.ToDouble(TxtPoints(4, i).Text)            ' get speed for slow motion
-                        ' A negative speed is made positive and written back to its box, e.g. -50
-                        ' becomes 50.
-                        If dblSlowspeed(i) < 0 Then
-                            dblSlowspeed(i) = dblSlowspeed(i) * -1
-                            TxtPoints(4, i).Text = Convert.ToString(dblSlowspeed(i))
-                        End If
-                        ' Any speed other than exactly 100 marks the scene as slow motion, e.g. 50
-                        ' gives True and 100 gives False.
-                        blSlow(i) = dblSlowspeed(i) <> 100.0                      '  set slow motion flag
-                        strCaption(i) = TxtPoints(5, i).Text                    '  get caption for scene
-                        ' One scene per line, e.g. 12,20,False,True,14,18,50,Goal. The booleans
-                        ' are written as True or False, and the caption comes last.
-                        strSngle = dblPositionX(i).ToString + "," + dblPositionY(i).ToString + "," + _
-                                   blNextitem(i).ToString + ","
-                        strSngle = strSngle + blSlow(i).ToString + "," + dblSlowX(i).ToString + "," + dblSlowY(i).ToString + ","
-                        strSngle = strSngle + dblSlowspeed(i).ToString + "," + strCaption(i)
-                        file.WriteLine(strSngle)
-                    Next i
-                    file.Close()
+                    ' False overwrites any existing file rather than appending. Using closes it even
+                    ' when a line fails.
+                    Using file As New System.IO.StreamWriter(strScenesPath, False)
+                        ''  write each scened into file on separate line as
+                        ''  <X>,<y>,<next playlist item>,<slow motion flag>,<slow motion X>,<Slow motion  y>,
+                        ''  <Slow motion speed in %>,<caption> 
+                        For i = 0 To intScenes - 1
+                            dblPositionX(i) = Convert.ToDouble(TxtPoints(0, i).Text)             ' get start of scene
+                            ' Start points pass 5.0 and end points pass 0.0 to CheckDuration. Only
+                            ' end-point resets get a message; start-point resets are just flagged so
+                            ' that the boxes are redrawn.
+                            blPointreset = CheckDuration(dblPositionX(i), intPlitem(i), 5.0)
+                            If blPointreset Then                                    '  if we reset the point, flag this
+                                blPointchanged = True
+                            End If
+                            dblPositionY(i) = Convert.ToDouble(TxtPoints(1, i).Text)             ' get end of scene
+                            blPointreset = CheckDuration(dblPositionY(i), intPlitem(i), 0.0)
+                            If blPointreset Then                                    '  if we reset the point, flag this
+                                MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                                       "It is reset to the end of the video.", MsgBoxStyle.Information)
+                                blPointchanged = True
+                            End If
+                            dblSlowX(i) = Convert.ToDouble(TxtPoints(2, i).Text)      ' get slow motionstart of scene
+                            blPointreset = CheckDuration(dblSlowX(i), intPlitem(i), 5.0)
+                            If blPointreset Then                          '  if we reset the point, flag this
+                                blPointchanged = True
+                            End If
+                            dblSlowY(i) = Convert.ToDouble(TxtPoints(3, i).Text)      ' get slow motion end of scene
+                            blPointreset = CheckDuration(dblSlowY(i), intPlitem(i), 0.0)
+                            If blPointreset Then                          '  if we reset the point, flag this
+                                MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                                       "It is reset to the end of the video.", MsgBoxStyle.Information)
+                                blPointchanged = True
+                            End If
+                            dblSlowspeed(i) = Convert.ToDouble(TxtPoints(4, i).Text)            ' get speed for slow motion
+                            ' A negative speed is made positive and written back to its box, e.g. -50
+                            ' becomes 50.
+                            If dblSlowspeed(i) < 0 Then
+                                dblSlowspeed(i) = dblSlowspeed(i) * -1
+                                TxtPoints(4, i).Text = Convert.ToString(dblSlowspeed(i))
+                            End If
+                            ' Any speed other than exactly 100 marks the scene as slow motion, e.g. 50
+                            ' gives True and 100 gives False.
+                            blSlow(i) = dblSlowspeed(i) <> 100.0                      '  set slow motion flag
+                            strCaption(i) = TxtPoints(5, i).Text                    '  get caption for scene
+                            ' One scene per line, e.g. 12.5,20,False,True,14,18,50,Goal. The numbers take a
+                            ' decimal point in every culture, the booleans are written as True or False,
+                            ' and the caption comes last.
+                            strSngle = Convert.ToString(dblPositionX(i), Globalization.CultureInfo.InvariantCulture) + "," + Convert.ToString(dblPositionY(i), Globalization.CultureInfo.InvariantCulture) + "," + _
+                                       blNextitem(i).ToString + ","
+                            strSngle = strSngle + blSlow(i).ToString + "," + Convert.ToString(dblSlowX(i), Globalization.CultureInfo.InvariantCulture) + "," + Convert.ToString(dblSlowY(i), Globalization.CultureInfo.InvariantCulture) + ","
+                            strSngle = strSngle + Convert.ToString(dblSlowspeed(i), Globalization.CultureInfo.InvariantCulture) + "," + strCaption(i)
+                            file.WriteLine(strSngle)
+                        Next i
+                    End Using
                     ' The recent-file entry and the playlist are written only after the scene file
                     ' has been closed without an exception.
                     SaveRecentFile(strScenesPath)
@@ -545,11 +547,13 @@ Partial Public Class Form1
                     cmdInclude.Enabled = False  ' so we disable the Include button
                 End If
                 If intCurrentscene > 0 And intCurrentscene <= blNextitem.Count Then
-                    Do Until blNextitem(intCurrentscene - 1) = True
+                    Do Until intCurrentscene = blNextitem.Count OrElse blNextitem(intCurrentscene - 1) = True
                         ' do not add point if not on next playlist item
                         intCurrentscene += 1
                     Loop
                     intCurrentscene += 1    '  go to next scene not to be skipped
+                    ' Past the last scene there is nothing left to record.
+                    If intCurrentscene > blNextitem.Count Then cmdInclude.Enabled = False
                     blRecordaddscene = False
                     blRecordstart = True
                     cmdInclude.Text = "Include"                         ' now set button back to start point

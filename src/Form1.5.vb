@@ -181,7 +181,8 @@ Partial Public Class Form1
         Dim BoxCInd As Integer = TabPage10.Controls.IndexOfKey("txtBox" + BoxSuf + "C")
         Dim BoxDInd As Integer = TabPage10.Controls.IndexOfKey("txtBox" + BoxSuf + "D")
 
-        ' A value of 100 disables both boxes; non-numeric text makes CInt throw.
+        ' A value of 100 disables both boxes; non-numeric text leaves them as they are.
+        If Not IsNumeric(sender.Text) Then Exit Sub
         If CInt(sender.Text) = 100 Then
             TabPage10.Controls.Item(BoxCInd).Enabled = False
             TabPage10.Controls.Item(BoxDInd).Enabled = False

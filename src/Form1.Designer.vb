@@ -847,7 +847,7 @@ Partial Class Form1
         '
         Me.menuExit.Image = My.Resources.Resources.Exit_16x
         Me.menuExit.Name = "menuExit"
-        Me.menuExit.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.X), System.Windows.Forms.Keys)
+        Me.menuExit.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F4), System.Windows.Forms.Keys)
         Me.menuExit.Size = New System.Drawing.Size(138, 22)
         Me.menuExit.Text = "E&xit"
         '

@@ -157,7 +157,8 @@ Partial Public Class Form1
                     dblPositionX(intLine) = dblPositionY(intLine - 1) + 2
                     blOverlap = True
                 End If
-                If dblPositionY(intLine) < dblPositionY(intLine - 1) Then
+                ' An end short of a start that was moved is moved along with it.
+                If dblPositionY(intLine) < dblPositionY(intLine - 1) Or (blOverlap And dblPositionY(intLine) < dblPositionX(intLine)) Then
                     dblPositionY(intLine) = dblPositionY(intLine - 1) + 6
                     blOverlap = True
                 End If
@@ -179,22 +180,23 @@ Partial Public Class Form1
                 'Setting default start point
                 blNextitem.Insert(0, False)
                 ' strCaption has not had its insert yet, so index 0 is still the old first scene's
-                ' caption. With no scenes at all, this read throws and the error message is shown.
-                strTemp = strCaption(0)
+                ' caption. With no scenes at all, the first scene gets an empty caption.
+                strTemp = If(strCaption.Count > 0, strCaption(0), "")
                 strCaption.Insert(0, strTemp)
                 ' The first scene always uses playlist item 0.
                 intPlitem.Insert(0, 0)
 
                 ' Dropping ahead of the old first scene, which is now at index 1, the start goes
                 ' 10 before that scene's start and the end 5 before it, both floored at 0. If the
-                ' old first scene starts at 8, the start becomes 0 and the end 3.
-                If dblPositionX(0) > dblPositionX(1) Then
+                ' old first scene starts at 8, the start becomes 0 and the end 3. With no old first
+                ' scene, the points stay as given.
+                If dblPositionX.Count > 1 AndAlso dblPositionX(0) > dblPositionX(1) Then
                     dblPositionX(0) = dblPositionX(1) - 10
                     If dblPositionX(0) < 0 Then dblPositionX(0) = 0
                     dblSlowX(0) = dblPositionX(0)
                     blOverlap = True
                 End If
-                If dblPositionY(0) > dblPositionX(1) Then
+                If dblPositionY.Count > 1 AndAlso dblPositionY(0) > dblPositionX(1) Then
                     dblPositionY(0) = dblPositionX(1) - 5
                     If dblPositionY(0) < 0 Then dblPositionY(0) = 0
                     dblSlowY(0) = dblPositionY(0)
@@ -217,6 +219,12 @@ Partial Public Class Form1
             If blReset = True And blOverlap = False Then MsgBox("One of the Scene points is outside the duration of the video file. It is reset to within the video duration.", MsgBoxStyle.Information)
             If blOverlap = True Then MsgBox("The new Scene overlaps an existing scene. It is reset according to its position in the sequence.", MsgBoxStyle.Information)
         Catch ex As Exception
+            ' The new scene is taken back out of the lists that already hold it, and a Next flag it
+            ' took over goes back to the scene before it.
+            If intLine > 0 AndAlso blNextitem.Count > intScenes AndAlso blNextitem(intLine) Then blNextitem(intLine - 1) = True
+            For Each lstScenes As ArrayList In {dblPositionX, dblPositionY, dblSlowX, dblSlowY, dblSlowspeed, blSlow, blNextitem, strCaption, intPlitem}
+                If lstScenes.Count > intScenes Then lstScenes.RemoveAt(intLine)
+            Next
             MsgBox("Error adding a new scene. The exception is: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
@@ -229,8 +237,8 @@ Partial Public Class Form1
             dblPositionX.RemoveAt(intLine)
             dblPositionY.RemoveAt(intLine)
             ' The removed scene's flag has to be read before its entry is removed. Otherwise the
-            ' Next flag would be lost rather than passed to the scene before it.
-            If blNextitem(intLine) Then blNextitem(intLine - 1) = True
+            ' Next flag would be lost rather than passed to the scene before it, if there is one.
+            If blNextitem(intLine) AndAlso intLine > 0 Then blNextitem(intLine - 1) = True
             blNextitem.RemoveAt(intLine)
             dblSlowX.RemoveAt(intLine)
             dblSlowY.RemoveAt(intLine)

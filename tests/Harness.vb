@@ -82,10 +82,10 @@ Public Module Harness
         Dim known = CInt(Field(form, "intFiles"))
         Dim entries = ""
         For k = 0 To known - 1
-            entries &= "<media src=""" & CType(Field(form, "plScenes"), WMPLib.IWMPPlaylist).Item(k).sourceURL & """/>" & vbCrLf
+            entries &= "<media src=""" & Security.SecurityElement.Escape(CType(Field(form, "plScenes"), WMPLib.IWMPPlaylist).Item(k).sourceURL) & """/>" & vbCrLf
         Next
         For Each file In files
-            entries &= "<media src=""" & file & """/>" & vbCrLf
+            entries &= "<media src=""" & Security.SecurityElement.Escape(file) & """/>" & vbCrLf
         Next
         Run(form, "SavePlaylist", working, entries, "SceneMax Playlist", "Imported video files")
         Run(form, "LoadPlaylist", working, known = 0)
@@ -126,7 +126,8 @@ Public Module Harness
 
     ''' <summary>
     ''' Runs an action and answers the modal windows it opens: message boxes are read and closed,
-    ''' a file dialog is given the next of the file names, and any other form goes to other.
+    ''' a file dialog is given the next of the file names (Nothing cancels it), and any other form
+    ''' goes to other.
     ''' </summary>
     Public Function Answer(action As Action, Optional dialog As FileDialog = Nothing, Optional fileNames() As String = Nothing,
                            Optional other As Action(Of Form) = Nothing) As List(Of String)
@@ -141,8 +142,9 @@ Public Module Harness
                         texts.Add(CStr(text.GetValue(open)))
                         open.Close()
                     ElseIf open.GetType().Name = "DialogForm" Then
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = names.Dequeue()
-                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+                        Dim name = names.Dequeue()
+                        If name IsNot Nothing Then CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = name
+                        CType(GetType(FileDialog).GetField(If(name Is Nothing, "cancelButton", "openSaveButton"), Hidden).GetValue(dialog), Button).PerformClick()
                     ElseIf other IsNot Nothing AndAlso open.Modal Then
                         other(open)
                     End If

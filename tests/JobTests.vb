@@ -157,7 +157,7 @@ Public Class JobTests
         Assert.Equal({"2,9,True,True,3,6,50,goal", "0,30,True,False,0,0,100,b"}, File.ReadAllLines(zsm))
         Dim wpl = XElement.Load(Path.ChangeExtension(zsm, ".wpl"))
         Assert.Equal({"a", "b"}, wpl.Descendants("media").Select(Function(m) Path.GetFileNameWithoutExtension(m.@src)))
-        Assert.Equal("My title", wpl.<smax>.<smtitle>.Value)
+        Assert.Equal("Tom & Jerry", wpl.<smax>.<smtitle>.Value)
         Assert.Equal("My description", wpl.<smax>.<smdesc>.Value)
         Assert.Equal({zsm}, RecentList())
     End Sub
@@ -173,7 +173,7 @@ Public Class JobTests
             Assert.Equal({"50", "100"}, Rows(form, "E"))
             Assert.Equal({"goal", "b"}, Rows(form, "F"))
             Assert.True(Box(form, 0, "C").Enabled)
-            Assert.Equal("My title", form.txtTitle.Text)
+            Assert.Equal("Tom & Jerry", form.txtTitle.Text)
             Assert.Equal("My description", form.txtDesc.Text)
         End Using
     End Sub
@@ -229,6 +229,9 @@ Public Class JobTests
     <Fact>
     Public Sub ExitClosesTheForm()
         Dim form = NewForm()
+        ' Ctrl+X in a text box is left to the box, to cut its text.
+        Run(form.txtTitle, "ProcessCmdKey", Message.Create(form.txtTitle.Handle, &H100, IntPtr.Zero, IntPtr.Zero), Keys.Control Or Keys.X)
+        Assert.False(form.IsDisposed)
         form.menuExit.PerformClick()
         Assert.True(form.IsDisposed)
     End Sub
@@ -266,11 +269,13 @@ Public Class JobTests
     ''' <summary>Saves two edited scenes of videos a and b through Save Scenes, and gives the .zsm path.</summary>
     Private Function SavedScenes() As String
         Dim zsm = Path.Combine(NewFolder(), "mine.zsm")
-        Using form = Loaded()
+        Dim folder = Directory.CreateDirectory(Path.Combine(NewFolder(), "Tom & Jerry's")).FullName
+        Using form = NewForm()
+            Import(form, Avi(folder, "a", 30), Avi(folder, "b", 30))
             For Each entry In {("A", "2"), ("B", "9"), ("C", "3"), ("D", "6"), ("E", "50"), ("F", "goal")}
                 Box(form, 0, entry.Item1).Text = entry.Item2
             Next
-            form.txtTitle.Text = "My title"
+            form.txtTitle.Text = "Tom & Jerry"
             form.txtDesc.Text = "My description"
             Assert.Empty(Answer(Sub() Press(form.cmdSave), form.SaveFileDialog, {zsm}))
         End Using

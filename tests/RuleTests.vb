@@ -18,8 +18,32 @@ Public Class RuleTests
                          Add(form, "20", "40", 3))
             ' Before the first scene, the points go 10 and 5 before its start, floored at 0.
             Assert.Equal({Overlap}, Add(form, "9", "12", 1))
-            Assert.Equal({"0.0", "8.0", "12.0", "20.0", "0.0"}, Rows(form, "A"))
-            Assert.Equal({"3.0", "10.0", "16.0", "30.0", "30.0"}, Rows(form, "B"))
+            ' A start moved past the scene before takes an end that lies short of it along.
+            Assert.Equal({Overlap}, Add(form, "1", "4", 2))
+            Assert.Equal({"0.0", "5.0", "8.0", "12.0", "20.0", "0.0"}, Rows(form, "A"))
+            Assert.Equal({"3.0", "9.0", "10.0", "16.0", "30.0", "30.0"}, Rows(form, "B"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddGivesAnEmptyListItsFirstSceneAndTakesBackOneThatFails()
+        Dim zsm = Path.Combine(NewFolder(), "none.zsm")
+        Using form = Loaded()
+            Answer(Sub() Press(form.cmdSave), form.SaveFileDialog, {zsm})
+            File.WriteAllText(zsm, "")
+            Assert.Empty(Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm}))
+            Assert.Empty(Add(form, "2", "5", 1))
+            Assert.Equal({"2.0"}, Rows(form, "A"))
+            Assert.Equal({"5.0"}, Rows(form, "B"))
+        End Using
+        ' Scenes opened without their playlist have no video to check a new scene against.
+        File.WriteAllLines(zsm, {"1,2,False,False,0,0,100,one", "5,6,True,False,0,0,100,two"})
+        File.Delete(Path.ChangeExtension(zsm, ".wpl"))
+        Using form = NewForm()
+            Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm})
+            Assert.StartsWith("Error adding a new scene.", Add(form, "3", "4", 2).Single())
+            Assert.Equal({"1.0", "5.0"}, Rows(form, "A"))
+            Assert.Equal({"one", "two"}, Rows(form, "F"))
         End Using
     End Sub
 
@@ -50,6 +74,10 @@ Public Class RuleTests
             Assert.True(Box(form, 10, "C").Enabled)
             Assert.True(Box(form, 10, "D").Enabled)
             Assert.False(Box(form, 1, "C").Enabled)
+            ' A box left empty keeps the slow-motion boxes as they are.
+            Box(form, 10, "E").Text = ""
+            Leave(Box(form, 10, "E"))
+            Assert.True(Box(form, 10, "C").Enabled)
             Box(form, 10, "E").Text = "100"
             Leave(Box(form, 10, "E"))
             Assert.False(Box(form, 10, "C").Enabled)
@@ -91,6 +119,42 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub IncludeWhileScenesPlayLeavesThePlayingSceneAlone()
+        Using form = Loaded()
+            Press(form.cmdPlayrec)
+            form.cmdPlay.PerformClick()
+            ' The first pair of points sets scene 1, the second adds a scene after it.
+            Assert.Empty(Answer(Sub()
+                                    For k = 1 To 4
+                                        Press(form.cmdInclude)
+                                    Next
+                                End Sub))
+            Dim controls = form.Player.Ctlcontrols
+            controls.currentPosition = 10.5
+            Run(form, "Timer_Tick", form.Timer, EventArgs.Empty)
+            ' Scene 1 has ended, and the added scene plays next in the same video.
+            Assert.Equal("a", controls.currentItem.name)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordingGoesOnPastAVideoThatNoSceneMovesOnFrom()
+        Dim folder = NewFolder()
+        Dim zsm = Path.Combine(folder, "held.zsm")
+        File.WriteAllText(Path.ChangeExtension(zsm, ".wpl"), "<smil><body><seq><media src=""" & Avi(folder, "a", 1) & """/><media src=""" & Avi(folder, "b", 1) &
+                          """/></seq></body><smax><smtitle>t</smtitle><smdesc>d</smdesc></smax></smil>")
+        File.WriteAllLines(zsm, {"0,1,False,False,0,0,100,one", "0,1,False,False,0,0,100,two"})
+        Using form = NewForm()
+            Assert.Empty(Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm}))
+            Press(form.cmdPlayrec)
+            Assert.True(Pump(Function() form.Player.Ctlcontrols.currentItem.name = "b", 3))
+            ' Video b has no scene left to record.
+            Assert.False(form.cmdInclude.Enabled)
+            Assert.True(Pump(Function() form.Player.playState = WMPLib.WMPPlayState.wmppsStopped, 3))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpenSkipsAMalformedLineAndReportsAMissingPlaylist()
         Dim zsm = Path.Combine(NewFolder(), "odd.zsm")
         File.WriteAllLines(zsm, {"1,2,False,False,0,0,100,one", "3,""4""x,True,False,0,0,100,two", "5,6,True,False,0,0,100,three"})
@@ -101,7 +165,36 @@ Public Class RuleTests
             Assert.EndsWith("is not valid and will be skipped.", shown(1))
             Assert.Equal({"1.0", "5.0"}, Rows(form, "A"))
             Assert.Equal({"one", "three"}, Rows(form, "F"))
+            ' Videos loaded next are listed from the first row on.
+            Dim video = Avi(Path.GetDirectoryName(zsm), "v", 9)
+            Import(form, video)
+            Assert.Equal("v", form.TabPage8.Controls("lblFileinfo0A").Text)
+            ' A playlist without the title block still gives its scenes, and the missing title is reported.
+            File.WriteAllText(Path.ChangeExtension(zsm, ".wpl"), "<smil><body><seq><media src=""" & video & """/></seq></body></smil>")
+            shown = Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm})
+            Assert.StartsWith("Error loading playlist file.", shown.Last())
+            Assert.Equal({"1.0", "5.0"}, Rows(form, "A"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScenesFilesUseAPointInEveryCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim zsm = Path.Combine(NewFolder(), "comma.zsm")
+            Using form = Loaded()
+                Box(form, 0, "A").Text = "2,5"
+                Answer(Sub() Press(form.cmdSave), form.SaveFileDialog, {zsm})
+            End Using
+            Assert.Equal("2.5,30,True,False,0,0,100,a", File.ReadAllLines(zsm)(0))
+            Using form = NewForm()
+                Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm})
+                Assert.Equal({"2,5", "0,0"}, Rows(form, "A"))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
@@ -129,6 +222,10 @@ Public Class RuleTests
         Dim first = Path.Combine(folder, "first.zsm"), second = Path.Combine(folder, "second.zsm")
         Using form = Loaded()
             Answer(Sub() Press(form.cmdSave), form.SaveFileDialog, {first})
+            ' Save As cancelled writes nothing.
+            form.txtTitle.Text = "Cancelled"
+            Assert.Empty(Answer(AddressOf form.menuSaveAs.PerformClick, form.SaveFileDialog, {Nothing}))
+            Assert.DoesNotContain("Cancelled", File.ReadAllText(Path.ChangeExtension(first, ".wpl")))
             Answer(AddressOf form.menuSaveAs.PerformClick, form.SaveFileDialog, {second})
             Dim entry = form.menuRecent.DropDownItems.Cast(Of ToolStripItem).Single(Function(item) item.Text = first)
             Assert.Empty(Answer(AddressOf entry.PerformClick))
