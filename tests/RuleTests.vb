@@ -139,12 +139,11 @@ Public Class RuleTests
 
     <Fact>
     Public Sub RecordingGoesOnPastAVideoThatNoSceneMovesOnFrom()
-        Dim folder = NewFolder()
-        Dim zsm = Path.Combine(folder, "held.zsm")
-        File.WriteAllText(Path.ChangeExtension(zsm, ".wpl"), "<smil><body><seq><media src=""" & Avi(folder, "a", 1) & """/><media src=""" & Avi(folder, "b", 1) &
-                          """/></seq></body><smax><smtitle>t</smtitle><smdesc>d</smdesc></smax></smil>")
-        File.WriteAllLines(zsm, {"0,1,False,False,0,0,100,one", "0,1,False,False,0,0,100,two"})
-        Using form = NewForm()
+        Dim zsm = Path.Combine(NewFolder(), "held.zsm")
+        Using form = Loaded(1)
+            Answer(Sub() Press(form.cmdSave), form.SaveFileDialog, {zsm})
+            ' Neither scene moves on to the next video.
+            File.WriteAllLines(zsm, {"0,1,False,False,0,0,100,one", "0,1,False,False,0,0,100,two"})
             Assert.Empty(Answer(Sub() Press(form.cmdLoad), form.OpenFileDialog, {zsm}))
             Press(form.cmdPlayrec)
             Assert.True(Pump(Function() form.Player.Ctlcontrols.currentItem.name = "b", 3))
