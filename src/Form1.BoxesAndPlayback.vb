@@ -300,9 +300,9 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub LoadPlaylist(strFilepath As String, blReset As Boolean)
         'load playlist file
-        Dim intIHold
+        Dim intOldfiles
         ' This keeps the old item count so the append branch starts at the first new item.
-        intIHold = intFiles
+        intOldfiles = intFiles
         Try
             ' The control and settings objects are fetched only on the first load.
             If Not blController Then
@@ -345,7 +345,7 @@ Partial Public Class Form1
                 txtTitle.Text = plScenes.name
                 txtDesc.Text = "My Scenes"
             Else
-                For i = intIHold To intFiles - 1
+                For i = intOldfiles To intFiles - 1
                     dblPositionX.Add(0.0)
                     dblPositionY.Add(plScenes.Item(i).duration)
                     If dblPositionY(dblPositionY.Count - 1) = 0.0 Then dblPositionY(dblPositionY.Count - 1) = 10
@@ -386,7 +386,7 @@ Partial Public Class Form1
     Private Sub WriteBoxes()
         'now write values to textboxes
         Dim blAddRemove As Boolean = False
-        Dim IhOLD As Integer
+        Dim intControlindex As Integer
         Try
             ' Mono's DomainUpDown keeps its selected index through Items.Clear, and a later
             ' selection then reads an item that is gone: the selections are cleared first.
@@ -400,19 +400,19 @@ Partial Public Class Form1
                 TxtPoints(0, i).Text = FormatNumber(dblPositionX(i), 1)
                 TxtPoints(1, i).Text = FormatNumber(dblPositionY(i), 1)
                 TxtPoints(2, i).Text = FormatNumber(dblSlowX(i), 1)
-                IhOLD = TabPage10.Controls.IndexOfKey("txtBox" & i & "C")
+                intControlindex = TabPage10.Controls.IndexOfKey("txtBox" & i & "C")
                 ' IndexOfKey returns -1 when no control has that name. Item(-1) then throws, and
                 ' the Catch below reports it.
-                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(IhOLD).Enabled = True
+                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
                 TxtPoints(3, i).Text = FormatNumber(dblSlowY(i), 1)
-                IhOLD = TabPage10.Controls.IndexOfKey("txtBox" & i & "D")
-                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(IhOLD).Enabled = True
+                intControlindex = TabPage10.Controls.IndexOfKey("txtBox" & i & "D")
+                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
                 TxtPoints(4, i).Text = FormatNumber(dblSlowspeed(i), 0)
                 TxtPoints(5, i).Text = strCaption(i)
                 'show corresponding playlist number in playlist in a label
-                IhOLD = TabPage9.Controls.IndexOfKey("lblFile" & i)
+                intControlindex = TabPage9.Controls.IndexOfKey("lblFile" & i)
                 ' This shows the one-based playlist number, so item index 0 displays as 1.
-                TabPage9.Controls.Item(IhOLD).Text = intPlitem(i) + 1
+                TabPage9.Controls.Item(intControlindex).Text = intPlitem(i) + 1
                 ' A scene that does not flow into the next item is listed for removal by its
                 ' one-based number. The scene after it is also listed when that scene does flow
                 ' on.
