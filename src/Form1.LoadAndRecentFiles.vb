@@ -59,13 +59,10 @@ Partial Public Class Form1
         MRUlist.Clear()
 
         Try
-            Dim line As String = ""
             Dim strReader As New StreamReader(folderPath)
 
-            ' ReadLine returns Nothing at end of file; the helper assigns and tests the line in
-            ' one expression.
-            Do While InlineAssignHelper(line, strReader.ReadLine()) IsNot Nothing
-                MRUlist.Enqueue(line)
+            Do Until strReader.EndOfStream
+                MRUlist.Enqueue(strReader.ReadLine())
             Loop
 
             strReader.Close()
@@ -75,15 +72,6 @@ Partial Public Class Form1
             Exit Sub
         End Try
     End Sub
-
-    ''' <summary>
-    ''' Stores value in target and also returns it, so an assignment can sit inside a loop
-    ''' condition.
-    ''' </summary>
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, value As T) As T
-        target = value
-        Return value
-    End Function
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim scrwidth As Integer
