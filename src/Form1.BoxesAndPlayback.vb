@@ -226,7 +226,7 @@ Partial Public Class Form1
         Try
             ' On the last scene there is nothing to skip to.
             If i >= intScenes - 1 Then Exit Sub
-            If CBool(blNextitem(i)) = True Then
+            If blNextitem(i) = True Then
                 'in this case, clip continues without any pause
                 Controller.next()
             Else
@@ -256,7 +256,7 @@ Partial Public Class Form1
                 cmdNextscene.Enabled = False
                 ' With Loop checked, playback restarts at scene 0 and the timer is re-enabled.
                 If ckbLoop.Checked Then PlayScenes()
-            ElseIf CBool(blNextitem(i)) = True Then
+            ElseIf blNextitem(i) = True Then
                 'in this case, clip continues without any pause
                 Controller.next()
             Else
@@ -273,7 +273,7 @@ Partial Public Class Form1
                 cmdNextscene.Enabled = False
             End If
             'handle slow motion if needed
-            If CBool(blSlow(i)) = True Then
+            If blSlow(i) = True Then
                 If Controller.currentPosition < dblSlowY(i) Then
                     If Controller.currentPosition >= dblSlowX(i) Then
                         ' The rate is set only while the position is between the slow start and
@@ -403,10 +403,10 @@ Partial Public Class Form1
                 intControlindex = TabPage10.Controls.IndexOfKey("txtBox" & i & "C")
                 ' IndexOfKey returns -1 when no control has that name. Item(-1) then throws, and
                 ' the Catch below reports it.
-                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
+                If blSlow(i) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
                 TxtPoints(3, i).Text = FormatNumber(dblSlowY(i), 1)
                 intControlindex = TabPage10.Controls.IndexOfKey("txtBox" & i & "D")
-                If CBool(blSlow(i)) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
+                If blSlow(i) = True Then TabPage10.Controls.Item(intControlindex).Enabled = True
                 TxtPoints(4, i).Text = FormatNumber(dblSlowspeed(i), 0)
                 TxtPoints(5, i).Text = strCaption(i)
                 'show corresponding playlist number in playlist in a label
@@ -420,7 +420,7 @@ Partial Public Class Form1
                     'add this to remove dropdown
                     dmRemove.Items.Add(CStr(i + 1))
                     If i < intScenes - 1 Then
-                        If CBool(blNextitem(i + 1)) = True Then
+                        If blNextitem(i + 1) = True Then
                             dmRemove.Items.Add(CStr(i + 2))
                         End If
                     End If
