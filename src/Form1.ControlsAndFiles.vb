@@ -199,8 +199,7 @@ Partial Public Class Form1
         Dim intOldsceneslines, intOldfileslines As Integer
         Dim intLinestohandle As Integer
 
-        ' The flag is an Object and starts as Nothing, which tests False, so the first call builds
-        ' the controls from scratch.
+        ' The flag starts False, so the first call builds the controls from scratch.
         If blBoxescreated Then
 
             ' Get the lines on the current form

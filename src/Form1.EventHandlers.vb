@@ -1,9 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    '' array lists for SceneMax file data
-    ''
-
     ''  saves points and other data to Sm file as well as playlist
     Private Sub SaveSMFile(ByVal blNewfile As Boolean)
         Dim strPlaylist As String       ' name of the playlist

@@ -8,8 +8,6 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     Private Sub SaveRecentFile(strPath As String)
         Dim folderPath As String
         folderPath = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) + "\SceneMax\Recent.txt"
