@@ -54,7 +54,7 @@ Partial Public Class Form1
                 ' The playlist entries are built before the dialog. Each item becomes one line, its
                 ' path escaped as XML, e.g. <media src="C:\v\a.mp4"/> followed by CR LF.
                 For i = 0 To plScenes.count - 1
-                    strPlr = strPlr + "<media src=" + Chr(34) + Security.SecurityElement.Escape(plScenes(i).sourceURL) + Chr(34) + "/>" + Chr(13) + Chr(10)
+                    strPlr = strPlr + "<media src=" + Chr(34) + Security.SecurityElement.Escape(plScenes(i).sourceURL) + Chr(34) + "/>" + vbCrLf
                 Next i
 
                 If blNewfile = True Then
@@ -99,7 +99,7 @@ Partial Public Class Form1
                             dblPositionY(i) = Convert.ToDouble(TxtPoints(1, i).Text)             ' get end of scene
                             blPointreset = CheckDuration(dblPositionY(i), intPlitem(i), 0.0)
                             If blPointreset Then                                    '  if we reset the point, flag this
-                                MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                                MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + vbCrLf + _
                                        "It is reset to the end of the video.", MsgBoxStyle.Information)
                                 blPointchanged = True
                             End If
@@ -111,7 +111,7 @@ Partial Public Class Form1
                             dblSlowY(i) = Convert.ToDouble(TxtPoints(3, i).Text)      ' get slow motion end of scene
                             blPointreset = CheckDuration(dblSlowY(i), intPlitem(i), 0.0)
                             If blPointreset Then                          '  if we reset the point, flag this
-                                MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                                MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + vbCrLf + _
                                        "It is reset to the end of the video.", MsgBoxStyle.Information)
                                 blPointchanged = True
                             End If
@@ -295,7 +295,7 @@ Partial Public Class Form1
                 dblPositionY(i) = Convert.ToDouble(TxtPoints(1, i).Text)             ' get end of scene
                 blPointreset = CheckDuration(dblPositionY(i), intPlitem(i), 0.0)
                 If blPointreset Then                                    '  if we reset the point, flag this
-                    MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                    MsgBox("The end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + vbCrLf + _
                            "It is reset to the end of the video.", MsgBoxStyle.Information)
                     blPointchanged = True
                 End If
@@ -307,7 +307,7 @@ Partial Public Class Form1
                 dblSlowY(i) = Convert.ToDouble(TxtPoints(3, i).Text)      ' get slow motion end of scene
                 blPointreset = CheckDuration(dblSlowY(i), intPlitem(i), 0.0)
                 If blPointreset Then                          '  if we reset the point, flag this
-                    MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + Chr(13) + Chr(10) + _
+                    MsgBox("The slow motion end point for Scene #" + CStr(i + 1) + " is beyond the duration of video " + plScenes(intPlitem(i)).name + vbCrLf + _
                            "It is reset to the end of the video.", MsgBoxStyle.Information)
                     blPointchanged = True
                 End If
